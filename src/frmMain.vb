@@ -184,7 +184,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Fills the template: B1 gets the distributor code and carton lines start at row 3. Any error
-    ''' jumps to Herr, which only resets the cursor and reports.
+    ''' jumps to Herr, which closes what was opened, resets the cursor and reports.
     ''' </summary>
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
         On Error GoTo Herr
@@ -206,6 +206,7 @@ Public Class frmMain
         Else
             Exit Sub
         End If
+        If filename = "" Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
         objApp = CreateObject("EXCEL.APPLICATION")
         Objbook = objApp.Workbooks.Open(Application.StartupPath & "\reports\xyz.xls")
@@ -250,6 +251,7 @@ Public Class frmMain
         End If
 
         Objbook.Close()
+        objApp.Quit()
         releaseObject(objApp)
         releaseObject(Objbook)
         releaseObject(ObjSheet)
@@ -260,6 +262,15 @@ Public Class frmMain
         End If
         Exit Sub
 Herr:
+        ' Closes the workbook, quits Excel and releases what was opened, so no hidden Excel stays
+        ' running. GoTo -1 ends the handling of the error, so Resume Next covers these lines.
+        On Error GoTo -1
+        On Error Resume Next
+        Objbook.Close()
+        objApp.Quit()
+        If objApp IsNot Nothing Then releaseObject(objApp)
+        If Objbook IsNot Nothing Then releaseObject(Objbook)
+        If ObjSheet IsNot Nothing Then releaseObject(ObjSheet)
         Me.Cursor = Cursors.Default
         MsgBox("حدث خطء", MsgBoxStyle.Critical, "نجم المبيعات")
 
@@ -281,6 +292,7 @@ Herr:
             ' This has no WHERE clause, so it sets ecode on every EntialD row. It runs only when
             ' Enter is pressed.
             objDataSS.DatabaseCommand("update EntialD set ecode = '" & txtCode.Text.Trim.Replace("'", "''") & "'")
+            CLICODE = txtCode.Text.Trim
         End If
     End Sub
 

@@ -5,6 +5,10 @@
 Public Class Application
     Public Property DisplayAlerts As Boolean = True
     Public ReadOnly Property Workbooks As New Workbooks
+
+    ' Excel ends its process here; the stand-in runs in the program's own, so there is nothing to end.
+    Public Sub Quit()
+    End Sub
 End Class
 
 Public Class Workbooks

@@ -82,17 +82,19 @@ Public Class frmMainTests
         Return T.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)
     End Function
 
-    ' Answers an export's modal windows from a timer: types SaveTo into the save dialog and closes
-    ' each message box. Returns what was shown, in order.
-    Private Function Answer(ByVal Form As frmMain, ByVal SaveTo As String) As List(Of String)
+    ' Answers an export's modal windows from a timer: types the next of SaveTo into each save dialog,
+    ' where "" cancels it, and closes each message box. Returns what was shown, in order.
+    Private Function Answer(ByVal Form As frmMain, ByVal ParamArray SaveTo() As String) As List(Of String)
         Dim Shown As New List(Of String)
+        Dim Dialogs = 0
         Dim Clock As New Timer With {.Interval = 100}
         AddHandler Clock.Tick,
             Sub()
                 If Field(Form.SFD, "form").Visible Then
                     Shown.Add("save dialog")
-                    Field(Form.SFD, "fileNameComboBox").Text = SaveTo
-                    Field(Form.SFD, "openSaveButton").PerformClick()
+                    Field(Form.SFD, "fileNameComboBox").Text = SaveTo(Dialogs)
+                    Field(Form.SFD, If(SaveTo(Dialogs) = "", "cancelButton", "openSaveButton")).PerformClick()
+                    Dialogs += 1
                 End If
                 For Each Box In Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name = "MessageBoxForm").ToList
                     Shown.Add(Field(Box, "msgbox_text"))
@@ -214,6 +216,8 @@ Public Class frmMainTests
         Dim SaveTo = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".xls")
         Dim Form = Start()
         AddByNumber(Form, "2", "1")
+        Form.txtCode.Text = "K9"
+        Enter(Form.txtCode)
         Dim Shown = Answer(Form, SaveTo)
         Form.btnExport.PerformClick()
         Assert.Equal("save dialog", Shown(0))
@@ -224,7 +228,7 @@ Public Class frmMainTests
         Using Stream As New FileStream(SaveTo, FileMode.Open)
             Dim Sheet = New HSSFWorkbook(Stream).GetSheet("Sheet1")
             Dim Cell = Function(R As Integer, C As Integer) Sheet.GetRow(R).GetCell(C).StringCellValue
-            Assert.Equal("D7", Cell(0, 1))
+            Assert.Equal("K9", Cell(0, 1))
             Assert.Equal({"T3", "S3", "T1", "S1", "T2", "S2"}, {Cell(2, 0), Cell(2, 1), Cell(3, 0), Cell(3, 1), Cell(4, 0), Cell(4, 1)})
             Assert.Equal(4, Sheet.LastRowNum)
         End Using
@@ -232,14 +236,17 @@ Public Class frmMainTests
     End Sub
 
     <Fact>
-    Public Sub ExportRefusesAnEmptyListAndCartonsWithoutLines()
+    Public Sub ExportRefusesAnEmptyListACancelledDialogAndCartonsWithoutLines()
         Dim SaveTo = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString & ".xls")
         Dim Form = Start()
-        Dim Shown = Answer(Form, SaveTo)
+        Dim Shown = Answer(Form, "", SaveTo)
         Form.btnExport.PerformClick()
         Assert.Equal({"حدد كرتونة على الاقل  لكى تقوم بتصديرها"}, Shown)
         Shown.Clear()
         AddByNumber(Form, "9")
+        Form.btnExport.PerformClick()
+        Assert.Equal({"save dialog"}, Shown)
+        Shown.Clear()
         Form.btnExport.PerformClick()
         Assert.Equal("save dialog", Shown(0))
         Assert.Equal("لا توجد اى خطوط بالكراتين المحددة", Shown(1))
