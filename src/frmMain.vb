@@ -45,25 +45,25 @@ Public Class frmMain
     ''' Adds a carton only if it is not already listed. Items are compared by Val, so "007" and 7
     ''' match.
     ''' </summary>
-    Private Sub AddBoxToLst(ByVal EER As Integer)
+    Private Sub AddBoxToLst(ByVal BoxNum As Integer)
         On Error Resume Next
         For i = 0 To lstOrder.Items.Count - 1
-            If Val(lstOrder.Items(i)) = EER Then
+            If Val(lstOrder.Items(i)) = BoxNum Then
                 Exit Sub
             End If
         Next
-        lstOrder.Items.Add(EER)
+        lstOrder.Items.Add(BoxNum)
 
     End Sub
 
-    Private Sub AddBoxToLstBoxs(ByVal EER As Integer)
+    Private Sub AddBoxToLstBoxs(ByVal BoxNum As Integer)
         On Error Resume Next
         For i = 0 To lstBoxs.Items.Count - 1
-            If Val(lstBoxs.Items(i)) = EER Then
+            If Val(lstBoxs.Items(i)) = BoxNum Then
                 Exit Sub
             End If
         Next
-        lstBoxs.Items.Add(EER)
+        lstBoxs.Items.Add(BoxNum)
     End Sub
 
     ''' <summary>
