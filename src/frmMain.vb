@@ -133,7 +133,7 @@ Public Class frmMain
     Private Sub btnAdd1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd1.Click
         On Error Resume Next
         If Val(txtBoxNum.Text) > 0 Then
-            AddBoxToLst((Val(txtBoxNum.Text)))
+            AddBoxToLst(Val(txtBoxNum.Text))
         End If
     End Sub
 
