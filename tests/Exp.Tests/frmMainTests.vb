@@ -60,7 +60,7 @@ Public Class frmMainTests
     End Sub
 
     Private Shared Sub Enter(ByVal Target As Control)
-        Raise(Target, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        Raise(Target, "OnKeyPress", New KeyPressEventArgs(ControlChars.Cr))
     End Sub
 
     Private Shared Function Items(ByVal Owner As Object) As String
